@@ -73,7 +73,7 @@ Public Class FormTests
         Using host As New FormHost()
             host.Form.lblFilePath.Text = folder
             host.Form.btnShred.PerformClick()
-            Assert.True(host.WaitFor(Function() host.Form.TextBox1.Text.Contains("Time taken")), host.Form.TextBox1.Text)
+            Assert.True(host.WaitFor(Function() host.Form.TextBox1.Text.Contains("Time taken for deleting the folder")), host.Form.TextBox1.Text)
             Assert.Contains("The folder has been successfully shredded and deleted.", host.Form.TextBox1.Text)
         End Using
         Assert.False(Directory.Exists(folder))
