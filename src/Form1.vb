@@ -286,7 +286,7 @@ Public Class Form1
     ''' cannot parse ends in the error message below.
     ''' </summary>
     Private Async Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim versionUrl As String = "https://vendor.example/versions/securedelete-version.txt"
+        Dim versionUrl As String = My.Settings.VersionUrl
         Try
             ' Check online for a newer release
             Using client As New HttpClient()

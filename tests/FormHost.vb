@@ -1,11 +1,13 @@
+Imports System.Net
 Imports System.Runtime.InteropServices
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' Opens the program's main form the way My.Application does and pumps its messages on the
-''' test thread. A timer closes each message box as it opens, noting "caption: text", and
-''' answers Mono's file and folder dialogs with Choice.
+''' test thread. Its update check asks the VersionServer, which answers latest. A timer closes
+''' each message box as it opens, noting "caption: text", and answers Mono's file and folder
+''' dialogs with Choice.
 ''' </summary>
 Friend NotInheritable Class FormHost
     Implements IDisposable
@@ -17,7 +19,8 @@ Friend NotInheritable Class FormHost
     Private ReadOnly _timer As New Timer With {.Interval = 50}
     Private ReadOnly _noted As New HashSet(Of Form)
 
-    Public Sub New()
+    Public Sub New(Optional latest As String = "1.0.4.0")
+        SecureDelete.My.MySettings.Default("VersionUrl") = VersionServer.Url & "?" & latest
         Dim app = SecureDelete.My.MyProject.Application
         app.GetType().GetMethod("OnCreateMainForm", Hidden).Invoke(app, Nothing)
         Form = app.GetType().GetProperty("MainForm", Hidden).GetValue(app)
@@ -85,5 +88,29 @@ Friend Module Disk
         Dim path = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
         Directory.CreateDirectory(path)
         Return path
+    End Function
+End Module
+
+''' <summary>A version server on 127.0.0.1 for the update check: it answers with the query text.</summary>
+Friend Module VersionServer
+    Public ReadOnly Url As String = Start()
+
+    Private Function Start() As String
+        Dim free As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        free.Start()
+        Dim address = $"http://127.0.0.1:{CType(free.LocalEndpoint, IPEndPoint).Port}/"
+        free.Stop()
+        Dim server As New HttpListener()
+        server.Prefixes.Add(address)
+        server.Start()
+        Threading.Tasks.Task.Run(Sub()
+                                     Do
+                                         Dim context = server.GetContext()
+                                         Dim body = Text.Encoding.UTF8.GetBytes(context.Request.Url.Query.TrimStart("?"c))
+                                         context.Response.OutputStream.Write(body, 0, body.Length)
+                                         context.Response.Close()
+                                     Loop
+                                 End Sub)
+        Return address & "versions/securedelete-version.txt"
     End Function
 End Module
