@@ -43,13 +43,14 @@ Public Class FormTests
     End Sub
 
     <Theory>
-    <InlineData(3)>
-    <InlineData(5)>
-    Public Sub ShredOnAFileOverwritesItWithZerosAndDeletesIt(passes As Integer)
+    <InlineData(3, 10000)>
+    <InlineData(5, 10000)>
+    <InlineData(3, 0)>
+    Public Sub ShredOnAFileOverwritesItWithZerosAndDeletesIt(passes As Integer, length As Integer)
         Dim folder = NewFolder()
         Dim file = Path.Combine(folder, "secret.bin")
         Dim copy = Path.Combine(folder, "link.bin")
-        Dim content = Enumerable.Repeat(CByte(&HAB), 10000).ToArray()
+        Dim content = Enumerable.Repeat(CByte(&HAB), length).ToArray()
         IO.File.WriteAllBytes(file, content)
         Assert.Equal(0, link(file, copy))
         Using host As New FormHost()
@@ -61,7 +62,7 @@ Public Class FormTests
             Assert.Equal(host.Form.ProgressBar1.Maximum, host.Form.ProgressBar1.Value)
         End Using
         Assert.False(IO.File.Exists(file))
-        Assert.Equal(New Byte(9999) {}, IO.File.ReadAllBytes(copy))
+        Assert.Equal(New Byte(length - 1) {}, IO.File.ReadAllBytes(copy))
     End Sub
 
     <Fact>
