@@ -89,6 +89,13 @@ Friend Module Disk
         Directory.CreateDirectory(path)
         Return path
     End Function
+
+    ''' <summary>A new file, "secret.txt" in a new folder.</summary>
+    Public Function NewFile() As String
+        Dim file = IO.Path.Combine(NewFolder(), "secret.txt")
+        IO.File.WriteAllText(file, "secret")
+        Return file
+    End Function
 End Module
 
 ''' <summary>A version server on 127.0.0.1 for the update check: it answers with the query text.</summary>

@@ -10,9 +10,8 @@ Public Class FormTests
 
     <Fact>
     Public Sub SelectFileAndSelectFolderShowTheChosenPath()
-        Dim folder = NewFolder()
-        Dim file = Path.Combine(folder, "secret.txt")
-        IO.File.WriteAllText(file, "secret")
+        Dim file = NewFile()
+        Dim folder = Path.GetDirectoryName(file)
         Using host As New FormHost()
             host.Choice = file
             host.Form.btnSelectFile.PerformClick()
@@ -25,9 +24,8 @@ Public Class FormTests
 
     <Fact>
     Public Sub DragIsAcceptedOnlyWhenEveryPathExists()
-        Dim folder = NewFolder()
-        Dim file = Path.Combine(folder, "secret.txt")
-        IO.File.WriteAllText(file, "secret")
+        Dim file = NewFile()
+        Dim folder = Path.GetDirectoryName(file)
         Using host As New FormHost()
             Dim drag = Function(paths As String())
                            Dim e As New DragEventArgs(New DataObject(DataFormats.FileDrop, paths), 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
@@ -82,11 +80,9 @@ Public Class FormTests
 
     <Fact>
     Public Sub ShredOnAPathThatNoLongerExistsTouchesNothing()
-        Dim folder = NewFolder()
-        Dim kept = Path.Combine(folder, "kept.txt")
-        IO.File.WriteAllText(kept, "kept")
+        Dim kept = NewFile()
         Using host As New FormHost()
-            host.Form.lblFilePath.Text = Path.Combine(folder, "gone.txt")
+            host.Form.lblFilePath.Text = Path.Combine(Path.GetDirectoryName(kept), "gone.txt")
             host.Form.btnShred.PerformClick()
             Assert.Contains(": The selected file or folder does not exist.", host.Boxes)
             Assert.Equal("", host.Form.TextBox1.Text)
@@ -111,7 +107,7 @@ Public Class FormTests
                 Process.Start("chmod", $"+x ""{browser}""").WaitForExit()
                 click()
                 Assert.True(host.WaitFor(Function() IO.File.Exists("received")))
-                Assert.Equal(browser.Replace("https:", "https:/"), IO.File.ReadAllText("received").Trim())
+                Assert.Equal(folder & "/https://vendor.example", IO.File.ReadAllText("received").Trim())
                 Assert.Equal(1, host.Boxes.Where(Function(box) box.StartsWith(": ")).Count())
             Finally
                 Environment.CurrentDirectory = before
