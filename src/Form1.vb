@@ -235,7 +235,7 @@ Public Class Form1
 
     ''' <summary>
     ''' This runs the shred on a pool thread. If the file still exists afterwards, it is truncated
-    ''' to zero length.
+    ''' to zero length; if that fails too, the error is rethrown so the folder is not deleted.
     ''' </summary>
     Private Async Function ShredAndDeleteFileAsync(path As String) As Task
         Await Task.Run(Sub() ShredFileAsync(path)) ' Shred the file asynchronously
@@ -248,6 +248,7 @@ Public Class Form1
                 End Using
             Catch ex As Exception
                 MessageBox.Show("An error occurred while shredding the file: " & ex.Message)
+                Throw
             End Try
         End If
     End Function

@@ -79,6 +79,21 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub ShredOnAFolderKeepsItAndSaysSoWhenAFileCannotBeOverwritten()
+        Dim file = NewFile()
+        ' Held open for reading only, as another program might, the file cannot be opened for writing.
+        Using reader As New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Using host As New FormHost()
+                host.Form.lblFilePath.Text = Path.GetDirectoryName(file)
+                host.Form.btnShred.PerformClick()
+                Assert.True(host.WaitFor(Function() host.Boxes.Any(Function(box) box.Contains("shredding the folder")) OrElse host.Form.TextBox1.Text.Contains("Time taken for deleting")))
+                Assert.DoesNotContain("successfully shredded and deleted", host.Form.TextBox1.Text)
+            End Using
+        End Using
+        Assert.Equal("secret", IO.File.ReadAllText(file))
+    End Sub
+
+    <Fact>
     Public Sub ShredOnAPathThatNoLongerExistsTouchesNothing()
         Dim kept = NewFile()
         Using host As New FormHost()
