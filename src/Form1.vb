@@ -44,7 +44,7 @@ Public Class Form1
             ' Shredding runs off the UI thread so the form keeps processing messages, which the
             ' worker's Me.Invoke calls depend on.
             Dim fileThread = New Thread(Sub()
-                                            ShredFileAsync(lblFilePath.Text)
+                                            ShredFile(lblFilePath.Text)
                                             ' The loop's last report is the start of the final
                                             ' chunk, so the bar is filled to Maximum here once the
                                             ' file is gone.
@@ -92,7 +92,7 @@ Public Class Form1
     ''' through Me.Invoke. Errors are written to TextBox1 and not rethrown, so callers cannot tell
     ''' whether the file was removed.
     ''' </summary>
-    Private Sub ShredFileAsync(path As String)
+    Private Sub ShredFile(path As String)
         Try
             Dim fileLength As Long = New FileInfo(path).Length
 
@@ -238,7 +238,7 @@ Public Class Form1
     ''' to zero length; if that fails too, the error is rethrown so the folder is not deleted.
     ''' </summary>
     Private Async Function ShredAndDeleteFileAsync(path As String) As Task
-        Await Task.Run(Sub() ShredFileAsync(path)) ' Shred the file asynchronously
+        Await Task.Run(Sub() ShredFile(path)) ' Shred the file asynchronously
 
         ' Truncate the file if it still exists after shredding
         If File.Exists(path) Then
