@@ -122,13 +122,13 @@ Public Class Form1
                               End Sub)
 
                     ' Overwrite the file with a zero-filled chunk
-                    Dim randomChunk As Byte() = New Byte(chunkSize - 1) {}
+                    Dim zeroChunk As Byte() = New Byte(chunkSize - 1) {}
                     For offset As Long = 0 To fileLength - 1 Step chunkSize
                         ' Each write covers one chunk, and the last is cut to what remains: a
                         ' 10000-byte file gets writes at offsets 0, 4096 and 8192, the last being
                         ' 10000 - 8192 = 1808 bytes.
                         Dim bytesToWrite As Integer = CInt(Math.Min(chunkSize, fileLength - offset))
-                        stream.Write(randomChunk, 0, bytesToWrite)
+                        stream.Write(zeroChunk, 0, bytesToWrite)
 
                         ' Progress uses the chunk's start offset, so with Maximum 100 the last
                         ' chunk of that file shows CInt(81.92) = 82. An empty file runs no
