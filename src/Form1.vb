@@ -214,11 +214,11 @@ Public Class Form1
             Dim totalElapsed As TimeSpan = totalStopwatch.Elapsed
 
             ' Calculate the total time taken for deleting the folder (excluding the time taken for file deletions)
-            Dim folderDeletionTime As TimeSpan = TimeSpan.Zero
+            Dim totalFileDeletionTime As TimeSpan = TimeSpan.Zero
             For Each fileTime As TimeSpan In fileDeletionTimes
-                folderDeletionTime += fileTime
+                totalFileDeletionTime += fileTime
             Next
-            Dim elapsedTimeExcludingFiles As TimeSpan = totalElapsed - folderDeletionTime
+            Dim elapsedTimeExcludingFiles As TimeSpan = totalElapsed - totalFileDeletionTime
 
             ' Update the UI with completion messages
             Dim message As String = $"The folder has been successfully shredded and deleted.{Environment.NewLine}"
