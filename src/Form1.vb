@@ -27,8 +27,7 @@ Public Class Form1
         Dim files As String() = CType(e.Data.GetData(DataFormats.FileDrop), String())
         If files IsNot Nothing AndAlso files.Length > 0 Then
             ' Only the first dropped item is used.
-            Dim targetPath As String = files(0)
-            lblFilePath.Text = targetPath
+            lblFilePath.Text = files(0)
         End If
     End Sub
 
